@@ -11,7 +11,7 @@ Module InfoModule
         ' At Func 250 nothing is drawn; at Func 100 only the two score lines are drawn.
         If Func = 250 Then Exit Sub
         DX.DrawString(165, 5, "SCORE", lRed)
-        DX.DrawString(165, 30, Format(oScore.h, "00000000"), lWhite)
+        DX.DrawString(165, 30, Format(oScore.Score, "00000000"), lWhite)
         DX.DrawString(375, 5, "HI-SCORE", lRed)
         DX.DrawString(375, 30, Format(oScore.HiScore, "00000000"), lWhite)
         If Func = 100 Then Exit Sub

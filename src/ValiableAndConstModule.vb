@@ -66,6 +66,13 @@ Module ValiableAndConstModule
     Public Const CLASS_MIDBOSS As Integer = 2
     Public Const CLASS_MAINBOSS As Integer = 3
 
+    Public Enum EnemyClassEnum
+        Zako = CLASS_ZAKO
+        BigZako = CLASS_MIDZAKO
+        Midboss = CLASS_MIDBOSS
+        Mainboss = CLASS_MAINBOSS
+    End Enum
+
     ''' <summary>
     ''' Values follow the hItem load order in ImageLoad.
     ''' </summary>
@@ -74,6 +81,14 @@ Module ValiableAndConstModule
     Public Const ITEM_POW As Integer = 2
     Public Const ITEM_BOMB As Integer = 3
     Public Const ITEM_HP As Integer = 4
+
+    Public Enum ItemEnum
+        Juel = ITEM_SCORES
+        BigJuel = ITEM_SCOREL
+        SmallBullet = ITEM_POW
+        BigBullet = ITEM_BOMB
+        LifePot = ITEM_HP
+    End Enum
 
     Public Const AIM_ANGLE As Integer = 0
     Public Const AIM_RADIAN As Integer = 1
