@@ -170,12 +170,12 @@ Public Class BalletAndBombTests
     Sub BulletsFlyByDegreesRadiansOrAtTheHeroine()
         Play.Start()
         ' The heroine's centre is 336, 446.
-        Dim aCases = {(AIM_ANGLE, 90.0, 300.0, 300.0), (AIM_RADIAN, Math.PI, 300.0, 297.0), (AIM_AIMING, 0.0, 336.0, 336.0)}
+        Dim aCases = {(AIM_ANGLE, 90.0, 300.0, 300.0, 103.0), (AIM_RADIAN, Math.PI, 300.0, 297.0, 100.0), (AIM_AIMING, 0.0, 336.0, 336.0, 103.0)}
         For Each c In aCases
             Dim b As New Ballet(c.Item3, 100, c.Item1, c.Item2)
             b.BalletMove()
             Assert.Equal(c.Item4, CDbl(b.X), 3)
-            Assert.Equal(If(c.Item1 = AIM_RADIAN, 100.0, 103.0), CDbl(b.Y), 3)
+            Assert.Equal(c.Item5, CDbl(b.Y), 3)
         Next
     End Sub
 
