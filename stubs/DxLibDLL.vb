@@ -22,6 +22,7 @@ Namespace DxLibDLL
         Private Shared fBack As New Bitmap(640, 480)
         Private Shared fFront As New Bitmap(640, 480)
         Private Shared fGraphics As Graphics = Graphics.FromImage(fBack)
+        Private Shared fFrontGraphics As Graphics = Graphics.FromImage(fFront)
         Private Shared fFont As New Font(FontFamily.GenericSansSerif, 16, GraphicsUnit.Pixel)
         ' Each graph is kept twice: as loaded, and with the transparent colour of its load time.
         Private Shared ReadOnly fGraphs As New List(Of Bitmap())
@@ -68,10 +69,11 @@ Namespace DxLibDLL
         ''' </summary>
         Public Shared Function ScreenFlip() As Integer
             Dim oShown As Bitmap = fBack
+            Dim oShownGraphics As Graphics = fGraphics
             fBack = fFront
+            fGraphics = fFrontGraphics
             fFront = oShown
-            fGraphics.Dispose()
-            fGraphics = Graphics.FromImage(fBack)
+            fFrontGraphics = oShownGraphics
             If fWindow IsNot Nothing AndAlso Not fWindow.IsDisposed Then
                 fWindow.Picture = fFront
                 fWindow.Refresh()
