@@ -83,7 +83,7 @@ Module EnemyModule
                         pX = 160 + Rand(288)
                         pY = 0
                     Case 6
-                        pX = 0
+                        pX = 160
                         pY = 0 + Rand(160)
                     Case 7
                         pX = 448

@@ -114,6 +114,17 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Sub EveryEnemyOfAGroundWaveStartsInsideTheField()
+        Play.Start()
+        vScroll = 400
+        For i = 1 To 10
+            EnemyEntry_GroundZako()
+        Next
+        EnemyMove()
+        Assert.Equal(30, Count(oEnemy))
+    End Sub
+
+    <Fact>
     Sub StageClearGoesToTheNextStageAndAfterFiveToLoopTwo()
         Play.Start()
         Func = FUNC_CLEAR
