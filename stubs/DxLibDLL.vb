@@ -31,7 +31,6 @@ Namespace DxLibDLL
         Private Shared fBrightAttr As Imaging.ImageAttributes
         Private Shared ReadOnly fHeld As New HashSet(Of Keys)
         Private Shared ReadOnly fSounds As New List(Of String)
-        Private Shared ReadOnly fLooping As New HashSet(Of Integer)
         Private Shared ReadOnly fRandom As New Random()
 
         Public Shared Function ChangeWindowMode(ByVal pMode As Integer) As Integer
@@ -218,8 +217,7 @@ Namespace DxLibDLL
         End Function
 
         ''' <summary>
-        ''' There is no sound device: a sound is a handle for its file, and only which sounds loop
-        ''' is kept.
+        ''' There is no sound device: a sound is a handle for its file, and playing it does nothing.
         ''' </summary>
         Public Shared Function LoadSoundMem(ByVal pPath As String) As Integer
             If Not IO.File.Exists(pPath.Replace("\"c, IO.Path.DirectorySeparatorChar)) Then Return -1
@@ -229,12 +227,10 @@ Namespace DxLibDLL
 
         Public Shared Function PlaySoundMem(ByVal pHandle As Integer, ByVal pPlayType As Integer) As Integer
             If pHandle < 0 OrElse pHandle >= fSounds.Count Then Return -1
-            If pPlayType = DX_PLAYTYPE_LOOP Then fLooping.Add(pHandle)
             Return 0
         End Function
 
         Public Shared Function StopSoundMem(ByVal pHandle As Integer) As Integer
-            fLooping.Remove(pHandle)
             Return 0
         End Function
 
