@@ -246,7 +246,7 @@ Module EnemyModule
                 End Select
             End If
 
-            If vBossFlag = 1 Then
+            If vBossFlag = 1 AndAlso pId = vBossID Then
                 'ステージクリア
                 vFade = 255
             End If

@@ -11,13 +11,9 @@ Module HitCheckModule
         For i = 0 To 99
             If Not (oShot(i) Is Nothing) Then
                 HitCheck_ShotEnemy(oShot(i))
-                ' The slot is checked again before the second test.
-                If Not (oShot(i) Is Nothing) Then
-                    HitCheck_GirlEnemy(oShot(i))
-
-                End If
             End If
         Next
+        HitCheck_GirlEnemy(Nothing)
 
         For i = 0 To 99
             If Not (oEnemy(i) Is Nothing) Then
@@ -49,7 +45,7 @@ Module HitCheckModule
     ''' Tests one player shot against the enemies in slot order. Exit For means a shot hits at most
     ''' one enemy.
     ''' </summary>
-    Private Sub HitCheck_ShotEnemy(pShot As Shot)
+    Private Sub HitCheck_ShotEnemy(ByRef pShot As Shot)
         Dim i As Integer
         Dim hitLocate As Locate
 
@@ -144,11 +140,10 @@ Module HitCheckModule
     ''' <summary>
     ''' Player body against one enemy. Contact damages the player and the enemy, and scores 10.
     ''' </summary>
-    Private Sub HitCheck_Enemy(pEnemy As Enemy) '自機VS敵
+    Private Sub HitCheck_Enemy(ByRef pEnemy As Enemy) '自機VS敵
 
 
         Dim hitLocate As Locate
-        Dim j As Integer
 
         '自機を判定
         hitLocate = CheckHitEnableEnemy(pEnemy, GetLocate(oGirl))
@@ -168,13 +163,14 @@ Module HitCheckModule
                 If pEnemy.DropItem > 0 Then
                     AddItem(pEnemy.DropItem(), GetCenterX(pEnemy), GetCenterY(pEnemy))
                 End If
+                pEnemy = Nothing
 
 
             Else
                 'では無い場合。被弾で消される敵
-                If oEnemy(j).isSubsume = 1 Then
-                    AddVanish(GetCenterX(oEnemy(j)), GetCenterY(oEnemy(j)), oEnemy(j).VanishKind)
-                    oEnemy(j) = Nothing
+                If pEnemy.isSubsume = 1 Then
+                    AddVanish(GetCenterX(pEnemy), GetCenterY(pEnemy), pEnemy.VanishKind)
+                    pEnemy = Nothing
 
                 End If
 
@@ -189,7 +185,7 @@ Module HitCheckModule
     ''' Enemy bullet against the player. It is a hit when the computed distance is less than the
     ''' bullet radius.
     ''' </summary>
-    Private Sub HitCheck_Ballet(pBallet As Ballet) '敵弾VS自機
+    Private Sub HitCheck_Ballet(ByRef pBallet As Ballet) '敵弾VS自機
         Dim radius, distance As Double
         Dim CenterReset As Integer
 
@@ -216,7 +212,7 @@ Module HitCheckModule
     ''' <summary>
     ''' Item pickup uses the same distance test as bullets, with the item radius.
     ''' </summary>
-    Private Sub HitCheck_Item(pItem As Item) '自機VSアイテム
+    Private Sub HitCheck_Item(ByRef pItem As Item) '自機VSアイテム
 
         '当たり判定関係を計算
         Dim radius, distance As Double
@@ -238,18 +234,23 @@ Module HitCheckModule
                 Case ITEM_POW
                     'パワーアップ！
                     DxLibDLL.DX.PlaySoundMem(hSPow, DX_PLAYTYPE_BACK)
+                    oGirl.PowerUp()
 
                 Case ITEM_BOMB
                     'ボム増加！
                     DxLibDLL.DX.PlaySoundMem(hSPow, DX_PLAYTYPE_BACK)
+                    oGirl.GainBomb(1)
 
                 Case ITEM_HP
                     '体力回復！
                     DxLibDLL.DX.PlaySoundMem(hSPow, DX_PLAYTYPE_BACK)
+                    oGirl.GainHP(1)
 
                 Case ITEM_SCORES, ITEM_SCOREL
                     '得点
                     DxLibDLL.DX.PlaySoundMem(hSJuel, DX_PLAYTYPE_BACK)
+                    vGetJuel += 1
+                    oScore.GainScore(If(pItem.Kind = ITEM_SCORES, 100, 500))
             End Select
             'アイテムの取得
             pItem = Nothing

@@ -194,12 +194,13 @@ Module HitCheckModule
             lObj2W = pObj2.Width
             lObj2H = pObj2.Height
         End If
-        Dim xa As Double = Math.Abs(pObj1.X - lObj2X)
-        Dim ya As Double = Math.Abs(pObj1.Y - lObj2Y)
+        ' X and Y are top-left corners, so the boxes are compared at their centres.
+        Dim xa As Double = Math.Abs(pObj1.X + pObj1.Width / 2 - (lObj2X + lObj2W / 2))
+        Dim ya As Double = Math.Abs(pObj1.Y + pObj1.Height / 2 - (lObj2Y + lObj2H / 2))
         Dim xb As Double = (pObj1.Width + lObj2W) / 2
         Dim yb As Double = (pObj1.Height + lObj2H) / 2
         ' Strict comparison, so boxes that only touch do not hit. For widths 16 and 4, xb is 10: a
-        ' distance of 9 hits and 10 does not.
+        ' centre distance of 9 hits and 10 does not.
         If xa < xb And ya < yb Then lAns = 1
         Return lAns
     End Function

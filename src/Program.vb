@@ -311,7 +311,9 @@ Module MainModule
         vGameOverCnt += 1
         ' The game over screen is held for 180 frames before returning to the title.
         If (vGameOverCnt > 180) Then
-
+            DxLibDLL.DX.StopSoundMem(hSBGM)
+            DxLibDLL.DX.StopSoundMem(hSBoss)
+            DxLibDLL.DX.PlaySoundMem(hSTitle, DxLibDLL.DX.DX_PLAYTYPE_LOOP)
             Func = FUNC_TITLE
         End If
 

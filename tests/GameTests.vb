@@ -82,13 +82,21 @@ Public Class PlayTests
     End Sub
 
     <Fact>
-    Sub PlayScrollsAndTheHeroineFiresOnHerOwn()
+    Sub PlayScrollsAndTheHeroineFiresOnHerOwnAndAShotStopsOnlyOnTheEnemyItOverlaps()
         Play.Start()
         For i = 1 To 15
             GameMain()
         Next
         Assert.Equal(15, vScroll)
         Assert.Equal(3, Count(oShot))
+
+        ObjectClear()
+        oEnemy(0) = New Enemy(3, 300, 100)
+        oShot(0) = New Shot(SHOT_NORMAL, 350, 120, 270)
+        oShot(1) = New Shot(SHOT_NORMAL, 270, 120, 270)
+        HitCheckShotToEnemy()
+        Assert.Null(oShot(0))
+        Assert.NotNull(oShot(1))
     End Sub
 
     <Fact>
@@ -106,6 +114,9 @@ Public Class PlayTests
         EnemyEntry()
         Assert.Equal(1, vBossFlag)
         Assert.Equal(EnemyClassEnum.Mainboss, CType(oEnemy(vBossID).EnemyClass, EnemyClassEnum))
+        oEnemy(vBossID + 1) = New Enemy(0, 300, 100)
+        DamageEnemy(vBossID + 1, 2, 0)
+        Assert.Equal(0, vFade)
         DamageEnemy(vBossID, 300, 0)
         For i = 1 To 255
             GameMain()
