@@ -13,7 +13,7 @@ Module HitCheckModule
                 HitCheck_ShotEnemy(oShot(i))
             End If
         Next
-        HitCheck_GirlEnemy(Nothing)
+        HitCheck_GirlEnemy()
 
         For i = 0 To 99
             If Not (oEnemy(i) Is Nothing) Then
@@ -98,7 +98,7 @@ Module HitCheckModule
     ''' Same flow as HitCheck_ShotEnemy, but the hit test uses the player sprite instead of the
     ''' shot.
     ''' </summary>
-    Private Sub HitCheck_GirlEnemy(pShot As Shot)
+    Private Sub HitCheck_GirlEnemy()
         Dim i As Integer
         Dim hitLocate As Locate
 
@@ -110,7 +110,6 @@ Module HitCheckModule
                 hitLocate = CheckHitEnableGirlEnemy(oEnemy(i), oGirl)
 
                 If hitLocate.X > 0 Then
-                    pShot = Nothing
                     oScore.GainScore(10)
 
 
