@@ -2,6 +2,7 @@ Imports DxLibDLL
 Imports DxLibDLL.DX
 ''' <summary>
 ''' スタートアップフォーム
+''' Main hides this form at startup; all drawing goes through DxLib.
 ''' </summary>
 Public Class Form1
     ''' <summary>
