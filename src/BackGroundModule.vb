@@ -5,7 +5,7 @@ Module BackGroundModule
 
         ' Five 95-pixel strips are drawn, and hBack(0) lands at the bottom.
         For i = 0 To 4 'n列目
-            DxLibDLL.DX.DrawGraph(160, i * 95 - vScroll Mod 95, hBack(4 - i), 0)
+            DxLibDLL.DX.DrawGraph(SCREEN_X, i * 95 - vScroll Mod 95, hBack(4 - i), 0)
 
 
         Next

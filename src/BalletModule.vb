@@ -5,7 +5,7 @@ Module BalletModule
     Public Sub BalletMain()
         Dim i As Integer
 
-        For i = 0 To 499
+        For i = 0 To BALLETS_MAX - 1
             If Not (oBallet(i) Is Nothing) Then
                 oBallet(i).BalletMove()
                 If (oBallet(i).Out = DTRUE) Then

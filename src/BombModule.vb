@@ -9,7 +9,7 @@ Module BombModule
         If oBomb Is Nothing Then Exit Sub
 
         DxLibDLL.DX.DrawGraph(SCREEN_X, SCREEN_Y, hBombEffect, DxLibDLL.DX.TRUE)
-        For j = 0 To 99
+        For j = 0 To ENEMIES_MAX - 1
             If oEnemy(j) IsNot Nothing Then
                 DamageEnemy(j, oBomb.Damage, 1)
             End If

@@ -49,11 +49,11 @@ Public Class Enemy
             Me.Handle = hEnemy(fEnemyType)
         End If
 
-        ' Kind is 1 only for types 5–7.
+        ' Kind is KIND_GROUND only for types 5–7.
         If fEnemyType < 5 Or fEnemyType >= 8 Then ''２：向きをセット（１：左向き　０：右向き）
-            fKind = 0
+            fKind = KIND_AIR
         Else
-            fKind = 1
+            fKind = KIND_GROUND
         End If
 
         ' HP per type: 0–2 and 5–7 take 2, 3–4 take 30, 8–9 take 60, 10 and up take 300.
@@ -185,16 +185,16 @@ Public Class Enemy
             ' 320) drifts left or straight, the left half drifts right or straight.
             If X > 320 Then
                 Select Case Rand(1)
-                    Case 0 : fVX = -3.0
+                    Case 0 : fVX = -AIRENEMY_SPEED
                     Case 1 : fVX = 0
                 End Select
             Else
                 Select Case Rand(1)
-                    Case 0 : fVX = 3.0
+                    Case 0 : fVX = AIRENEMY_SPEED
                     Case 1 : fVX = 0
                 End Select
             End If
-            fVY = 3.0
+            fVY = AIRENEMY_SPEED
         End If
         ' Types 0–2 move 30 frames at 3 px per frame, so they stop about 90 px below where they
         ' spawned.
@@ -204,11 +204,11 @@ Public Class Enemy
         If vTime = vMoveTime + vStayTime Then
             Me.Revise = 0
             Select Case Rand(2)
-                Case 0 : fVX = -3.0
+                Case 0 : fVX = -AIRENEMY_SPEED
                 Case 1 : fVX = 0
-                Case 2 : fVX = 3.0
+                Case 2 : fVX = AIRENEMY_SPEED
             End Select
-            fVY = 3.0
+            fVY = AIRENEMY_SPEED
         End If
 
     End Sub
@@ -218,16 +218,16 @@ Public Class Enemy
             Me.Revise = 1
             If X > 320 Then
                 Select Case Rand(1)
-                    Case 0 : fVX = -3
+                    Case 0 : fVX = -AIRENEMY_SPEED
                     Case 1 : fVX = 0
                 End Select
             Else
                 Select Case Rand(1)
-                    Case 0 : fVX = 3
+                    Case 0 : fVX = AIRENEMY_SPEED
                     Case 1 : fVX = 0
                 End Select
             End If
-            fVY = 3.0
+            fVY = AIRENEMY_SPEED
         End If
         If vTime = vMoveTime Then
             fVX = 0 : fVY = 0
@@ -235,10 +235,10 @@ Public Class Enemy
         If vTime = vMoveTime + vStayTime Then
             Me.Revise = 1
             Select Case Rand(1)
-                Case 0 : fVX = -3.0
+                Case 0 : fVX = -AIRENEMY_SPEED
                 Case 1 : fVX = 0.0
             End Select
-            fVY = -3.0
+            fVY = -AIRENEMY_SPEED
         End If
     End Sub
 
@@ -248,29 +248,29 @@ Public Class Enemy
 
             If X > 320 Then
                 Select Case Rand(1)
-                    Case 0 : fVX = -3.0
+                    Case 0 : fVX = -AIRENEMY_SPEED
                     Case 1 : fVX = 0.0
                 End Select
             Else
                 Select Case Rand(1)
-                    Case 0 : fVX = 3.0
+                    Case 0 : fVX = AIRENEMY_SPEED
                     Case 1 : fVX = 0.0
                 End Select
             End If
-            fVY = 3.0
+            fVY = AIRENEMY_SPEED
         End If
         ' Type 2 keeps moving down after vMoveTime because nothing stops it. With move 30 and stay
         ' 50, it changes to a random one of eight directions at frames 40 and 60 only.
         If vTime >= vMoveTime And vTime < vMoveTime + vStayTime AndAlso vTime Mod 20 = 0 Then
             Select Case Rand(7)
-                Case 0 : fVX = -3.0 : fVY = -3.0
-                Case 1 : fVX = 0.0 : fVY = -3.0
-                Case 2 : fVX = 3.0 : fVY = -3.0
-                Case 3 : fVX = -3.0 : fVY = 0.0
-                Case 4 : fVX = 3.0 : fVY = 0.0
-                Case 5 : fVX = -3.0 : fVY = 3.0
-                Case 6 : fVX = 0.0 : fVY = 3.0
-                Case 7 : fVX = 3.0 : fVY = 3.0
+                Case 0 : fVX = -AIRENEMY_SPEED : fVY = -AIRENEMY_SPEED
+                Case 1 : fVX = 0.0 : fVY = -AIRENEMY_SPEED
+                Case 2 : fVX = AIRENEMY_SPEED : fVY = -AIRENEMY_SPEED
+                Case 3 : fVX = -AIRENEMY_SPEED : fVY = 0.0
+                Case 4 : fVX = AIRENEMY_SPEED : fVY = 0.0
+                Case 5 : fVX = -AIRENEMY_SPEED : fVY = AIRENEMY_SPEED
+                Case 6 : fVX = 0.0 : fVY = AIRENEMY_SPEED
+                Case 7 : fVX = AIRENEMY_SPEED : fVY = AIRENEMY_SPEED
 
             End Select
         End If
@@ -279,10 +279,10 @@ Public Class Enemy
         If vTime = vMoveTime + vStayTime Then
             Me.Revise = 0
             Select Case Rand(1)
-                Case 0 : fVX = -3.0
+                Case 0 : fVX = -AIRENEMY_SPEED
                 Case 1 : fVX = 0.0
             End Select
-            fVY = -3.0
+            fVY = -AIRENEMY_SPEED
         End If
     End Sub
 
@@ -311,17 +311,17 @@ Public Class Enemy
 
     Public Sub SetMove_Sub4()
         fVX = 0.0
-        fVY = 1.0
+        fVY = GROUNDENEMY_SPEED
     End Sub
 
     Public Sub SetMove_Sub5()
-        fVX = 1.0
-        fVY = 1.0
+        fVX = GROUNDENEMY_SPEED
+        fVY = GROUNDENEMY_SPEED
     End Sub
 
     Public Sub SetMove_Sub6()
-        fVX = -1.0
-        fVY = 1.0
+        fVX = -GROUNDENEMY_SPEED
+        fVY = GROUNDENEMY_SPEED
     End Sub
 
     Public Sub SetMove_Sub7()
@@ -348,7 +348,7 @@ Public Class Enemy
             fVY = 0
         End If
         ' Reverses direction at the bounds X 160 and 480 − Width, keeping the boss between them.
-        If X <= 160 Or X + Width >= 480 Then
+        If X <= SCREEN_X Or X + Width >= SCREEN_X + SCREEN_W Then
             fVX = -fVX
         End If
     End Sub
@@ -543,9 +543,9 @@ Public Class Enemy
 
     Public Sub ItemDrop_Main()
         Select Case EnemyClass
-            Case 0 : ItemDrop_Zako()
-            Case 1 : ItemDrop_BigZako()
-            Case 2 : ItemDrop_MiddleBoss()
+            Case CLASS_ZAKO : ItemDrop_Zako()
+            Case CLASS_MIDZAKO : ItemDrop_BigZako()
+            Case CLASS_MIDBOSS : ItemDrop_MiddleBoss()
         End Select
     End Sub
 

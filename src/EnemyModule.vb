@@ -41,8 +41,8 @@ Module EnemyModule
         ' which is 85 waves.
         If vScroll > 0 And vScroll Mod 80 = 0 And vScroll <= 6800 Then
             For i = 0 To 1
-                pX = 160 + Rand(288)
-                pY = 0
+                pX = SCREEN_X + Rand(288)
+                pY = SCREEN_Y
                 n = EnemyID()
                 ' When EnemyID returns -1, this spawn is skipped rather than overwriting a slot.
                 If n <> -1 Then oEnemy(n) = New Enemy(pKind, pX, pY)
@@ -60,8 +60,8 @@ Module EnemyModule
         ' Every 240 scroll units up to 6800, which is 28 waves of one enemy.
         If vScroll > 0 And vScroll Mod 240 = 0 And vScroll <= 6800 Then
             pKind = 3 + Rand(1)
-            pX = 160 + Rand(256)
-            pY = 0
+            pX = SCREEN_X + Rand(256)
+            pY = SCREEN_Y
             n = EnemyID()
             If n <> -1 Then oEnemy(n) = New Enemy(pKind, pX, pY)
         End If
@@ -80,14 +80,14 @@ Module EnemyModule
                 pKind = 5 + Rand(2)
                 Select Case pKind
                     Case 5
-                        pX = 160 + Rand(288)
-                        pY = 0
+                        pX = SCREEN_X + Rand(288)
+                        pY = SCREEN_Y
                     Case 6
-                        pX = 160
-                        pY = 0 + Rand(160)
+                        pX = SCREEN_X
+                        pY = SCREEN_Y + Rand(160)
                     Case 7
                         pX = 448
-                        pY = 0 + Rand(160)
+                        pY = SCREEN_Y + Rand(160)
                 End Select
                 n = EnemyID()
                 If n <> -1 Then oEnemy(n) = New Enemy(pKind, pX, pY)
@@ -106,8 +106,8 @@ Module EnemyModule
             ' Mod binds tighter than +, so this is 8 + (vStage Mod 2): stage 0 gives 8, stage 1
             ' gives 9.
             pKind = 8 + vStage Mod 2
-            pX = 160 + Rand(120)
-            pY = 0
+            pX = SCREEN_X + Rand(120)
+            pY = SCREEN_Y
             n = EnemyID()
             If n <> -1 Then oEnemy(n) = New Enemy(pKind, pX, pY)
         End If
@@ -126,7 +126,7 @@ Module EnemyModule
             PlaySoundMem(hSBoss, DX_PLAYTYPE_LOOP)
 
             pKind = 9 + vStage
-            pX = 160 + Rand(120)
+            pX = SCREEN_X + Rand(120)
             pY = 90
             n = EnemyID()
             ' vBossID and vBossFlag are set only once the boss has a slot.
@@ -154,11 +154,11 @@ Module EnemyModule
     ''' </summary>
     Public Sub EnemyMove()
         Dim i As Integer
-        For i = 0 To 99
+        For i = 0 To ENEMIES_MAX - 1
             If Not oEnemy(i) Is Nothing Then
                 Call oEnemy(i).SetMove()
                 ' Clearing the slot lets EnemyID hand it out again.
-                If oEnemy(i).Out = 1 Then oEnemy(i) = Nothing
+                If oEnemy(i).Out = DTRUE Then oEnemy(i) = Nothing
             End If
         Next
     End Sub
@@ -168,18 +168,18 @@ Module EnemyModule
     ''' </summary>
     Public Sub EnemyDraw()
         Dim i As Integer
-        ' Kind 1 is drawn in a first pass, so Kind 0 enemies drawn afterwards appear on top of
+        ' Ground enemies are drawn in a first pass, so air enemies drawn afterwards appear on top of
         ' them.
-        For i = 0 To 99
+        For i = 0 To ENEMIES_MAX - 1
             If Not oEnemy(i) Is Nothing Then
-                If oEnemy(i).Kind = 1 Then
+                If oEnemy(i).Kind = KIND_GROUND Then
                     Call oEnemy(i).Draw()
                 End If
             End If
         Next
-        For i = 0 To 99
+        For i = 0 To ENEMIES_MAX - 1
             If Not oEnemy(i) Is Nothing Then
-                If oEnemy(i).Kind = 0 Then
+                If oEnemy(i).Kind = KIND_AIR Then
                     Call oEnemy(i).Draw()
                 End If
             End If
@@ -200,16 +200,16 @@ Module EnemyModule
         If oEnemy(pId).Kill = 1 Then
             'Enemy死亡
             Select Case oEnemy(pId).EnemyClass
-                Case 0 '雑魚:貧
+                Case CLASS_ZAKO '雑魚:貧
                     PlaySoundMem(hSBangS, DX_PLAYTYPE_BACK)
                     oScore.GainScore(10)
-                Case 1 '雑魚:富
+                Case CLASS_MIDZAKO '雑魚:富
                     PlaySoundMem(hSBangS, DX_PLAYTYPE_BACK)
                     oScore.GainScore(50)
-                Case 2 '中ボス
+                Case CLASS_MIDBOSS '中ボス
                     PlaySoundMem(hSBangB, DX_PLAYTYPE_BACK)
                     oScore.GainScore(250)
-                Case 3 'ボス
+                Case CLASS_MAINBOSS 'ボス
                     PlaySoundMem(hSBangB, DX_PLAYTYPE_BACK)
                     oScore.GainScore(1000)
             End Select
@@ -217,15 +217,15 @@ Module EnemyModule
             '消滅の生成
             n = VanishID()
             Select Case oEnemy(pId).EnemyClass
-                Case 0
-                    pType = 0
-                Case 1
-                    pType = 1
-                Case 2
-                    pType = 2
-                Case 3
+                Case CLASS_ZAKO
+                    pType = VANISH_SMALL
+                Case CLASS_MIDZAKO
+                    pType = VANISH_MIDDLE
+                Case CLASS_MIDBOSS
+                    pType = VANISH_LARGE
+                Case CLASS_MAINBOSS
                     ' Bosses reuse the middle boss vanish type.
-                    pType = 2
+                    pType = VANISH_LARGE
             End Select
             If n <> -1 Then
                 pX = oEnemy(pId).X + oEnemy(pId).Width / 2
@@ -237,11 +237,11 @@ Module EnemyModule
             If pBom = 0 AndAlso Not oGirl Is Nothing Then
                 'MP増加
                 Select Case oEnemy(pId).EnemyClass
-                    Case 0
+                    Case CLASS_ZAKO
                         oGirl.GainMP(10)
-                    Case 1
+                    Case CLASS_MIDZAKO
                         oGirl.GainMP(50)
-                    Case 2
+                    Case CLASS_MIDBOSS
                         oGirl.GainMP(100)
                 End Select
             End If

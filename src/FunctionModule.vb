@@ -9,7 +9,7 @@ Module FunctionModule
         Dim i As Integer
 
         ShotID = -1
-        For i = 0 To 99
+        For i = 0 To SHOTS_MAX - 1
             If oShot(i) Is Nothing Then
                 ShotID = i
                 Exit For
@@ -23,7 +23,7 @@ Module FunctionModule
         Dim i As Integer
 
         EnemyID = -1
-        For i = 0 To 99
+        For i = 0 To ENEMIES_MAX - 1
             If oEnemy(i) Is Nothing Then
                 EnemyID = i
                 Exit For
@@ -40,7 +40,7 @@ Module FunctionModule
         Dim i As Integer
 
         BalletID = -1
-        For i = 0 To 499
+        For i = 0 To BALLETS_MAX - 1
             If oBallet(i) Is Nothing Then
                 BalletID = i
                 Exit For
@@ -54,7 +54,7 @@ Module FunctionModule
         Dim i As Integer
 
         VanishID = -1
-        For i = 0 To 99
+        For i = 0 To VANISH_MAX - 1
             If oVanish(i) Is Nothing Then
                 VanishID = i
                 Exit For
@@ -68,7 +68,7 @@ Module FunctionModule
         Dim i As Integer
 
         ItemID = -1
-        For i = 0 To 99
+        For i = 0 To ITEMS_MAX - 1
             If oItem(i) Is Nothing Then
                 ItemID = i
                 Exit For

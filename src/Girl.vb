@@ -27,7 +27,7 @@ Public Class Girl
         fMP = 0
         fBomb = 3
         fLevel = 0
-        fArm = 0
+        fArm = SHOT_NORMAL
 
         fOver = 0
         Revise = 1
@@ -80,7 +80,7 @@ Public Class Girl
 
                 vUseBomb = 1
 
-                oBomb = New Bomb(1)
+                oBomb = New Bomb(BOMB_QUICK)
 
                 RankUp(-5)
 
@@ -90,13 +90,13 @@ Public Class Girl
         If (dbIPT And oConfig.MagicButton) Then
 
             ' Needs a full 1000 MP and no active bomb, and empties the gauge.
-            If oBomb Is Nothing And fMP >= 1000 Then
+            If oBomb Is Nothing And fMP >= CHARGE_MAX Then
 
                 vChargeUse += 1
 
                 fMP = 0
 
-                oBomb = New Bomb(2)
+                oBomb = New Bomb(BOMB_CHARGE)
 
             End If
         End If
@@ -110,16 +110,16 @@ Public Class Girl
         ' If opposite directions are both held, down wins over up and right wins over left. A
         ' diagonal moves 3 on each axis.
         If (dbIPT And 8) <> 0 Then
-            dY = -3
+            dY = -GIRL_SPEED
         End If
         If (dbIPT And 1) <> 0 Then
-            dY = 3
+            dY = GIRL_SPEED
         End If
         If (dbIPT And 2) <> 0 Then
-            dX = -3
+            dX = -GIRL_SPEED
         End If
         If (dbIPT And 4) <> 0 Then
-            dX = 3
+            dX = GIRL_SPEED
         End If
 
         Move(dX, dY)
@@ -167,11 +167,11 @@ Public Class Girl
 
         ' The last gain can overshoot 1000, for example 999 + 5 gives 1004. The charge sound plays
         ' once on crossing.
-        If fMP < 1000 Then
+        If fMP < CHARGE_MAX Then
 
             fMP += pMP
 
-            If fMP >= 1000 Then
+            If fMP >= CHARGE_MAX Then
                 PlaySoundMem(hSCharge, DX_PLAYTYPE_BACK)
             End If
 
@@ -235,7 +235,7 @@ Public Class Girl
             {270, 270, 270, 270, 270}
             }
 
-        If fArm = 0 Then
+        If fArm = SHOT_NORMAL Then
             PlaySoundMem(hSShot, DX_PLAYTYPE_BACK)
         Else
             PlaySoundMem(hSLaser, DX_PLAYTYPE_BACK)
@@ -277,7 +277,7 @@ Public Class Girl
 
             fBomb -= 1
 
-            oBomb = New Bomb(1)
+            oBomb = New Bomb(BOMB_QUICK)
 
         End If
 

@@ -14,23 +14,23 @@ Module HitCheckModule
         ' lWork keeps the enemy's class from before DamageEnemy runs, so the shot decision below
         ' uses the class the enemy had when hit.
         Dim i, j, lWork As Integer
-        For i = 0 To 99
+        For i = 0 To SHOTS_MAX - 1
             If oShot(i) IsNot Nothing Then
-                For j = 0 To 99
+                For j = 0 To ENEMIES_MAX - 1
                     If oEnemy(j) IsNot Nothing Then
                         If IsHit(oShot(i), oEnemy(j)) = 1 Then
                             lWork = oEnemy(j).EnemyClass
                             DamageEnemy(j, oShot(i).AP, 0)
-                            ' Type 0 shots vanish on their first hit. Other shots pass through
-                            ' class 0 enemies and stop only on an enemy with a class above 0.
-                            If oShot(i).Type = 0 Then
+                            ' Normal shots vanish on their first hit. Lasers pass through
+                            ' CLASS_ZAKO enemies and stop only on an enemy of a higher class.
+                            If oShot(i).Type = SHOT_NORMAL Then
                                 '非強化弾は消える
                                 oShot(i) = Nothing
                                 ' oShot(i) is now Nothing, so the inner loop must stop before
                                 ' IsHit reads it again.
                                 Exit For
                             Else
-                                If lWork > 0 Then
+                                If lWork > CLASS_ZAKO Then
                                     oShot(i) = Nothing
                                     Exit For
                                 End If
@@ -49,7 +49,7 @@ Module HitCheckModule
         ' No bullet checks while invincible or while vFade is above 0.
         If oGirl.Invinsible = 1 Then Exit Sub
         If vFade > 0 Then Exit Sub
-        For i = 0 To 499
+        For i = 0 To BALLETS_MAX - 1
             If oBallet(i) IsNot Nothing Then
                 ' The player side uses the reduced 4x4 box from IsHit, not the full sprite.
                 If IsHit(oBallet(i), oGirl, 1) = 1 Then
@@ -64,7 +64,7 @@ Module HitCheckModule
                             Else
                                 oGirl.GainHP(-1)
                                 If oGirl.Over = 1 Then
-                                    oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, 0)
+                                    oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, VANISH_SMALL)
                                     ' The heroine is gone, so the loop cannot continue; the bullet
                                     ' that hit is left in place.
                                     oGirl = Nothing
@@ -82,7 +82,7 @@ Module HitCheckModule
                         oGirl.GainHP(-1)
                         If oGirl.Over = 1 Then
                             '残機が無ければゲームオーバー
-                            oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, 0)
+                            oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, VANISH_SMALL)
                             oGirl = Nothing
                             Exit Sub
                         Else
@@ -105,11 +105,11 @@ Module HitCheckModule
         If oGirl Is Nothing Then Exit Sub
         If oGirl.Invinsible = 1 Then Exit Sub
         If vFade > 0 Then Exit Sub
-        For i = 0 To 99
+        For i = 0 To ENEMIES_MAX - 1
             '体当たりをする敵だけ
             If oEnemy(i) IsNot Nothing Then
-                ' Only enemies of Kind 0 (body-ramming enemies) are checked.
-                If oEnemy(i).Kind = 0 Then
+                ' Only air enemies (KIND_AIR), which ram the heroine, are checked.
+                If oEnemy(i).Kind = KIND_AIR Then
                     If IsHit(oEnemy(i), oGirl, 1) = 1 Then
                         If oConfig.AutoBomb = 1 Then
                             '爆弾自動仕様
@@ -120,7 +120,7 @@ Module HitCheckModule
                                 Else
                                     oGirl.GainHP(-1)
                                     If oGirl.Over = 1 Then
-                                        oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, 0)
+                                        oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, VANISH_SMALL)
                                         oGirl = Nothing
                                         Exit Sub
                                     Else
@@ -135,7 +135,7 @@ Module HitCheckModule
                             oEnemy(i) = Nothing
                         Else
                             '通常仕様
-                            If oEnemy(i).EnemyClass > 2 Then
+                            If oEnemy(i).EnemyClass > CLASS_MIDBOSS Then
                                 oGirl.GainHP(-99)
                             Else
                                 oGirl.GainHP(-1)
@@ -143,7 +143,7 @@ Module HitCheckModule
                             End If
                             If oGirl.Over = 1 Then
                                 '残機が無ければゲームオーバー
-                                oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, 0)
+                                oGirlVanish = New Vanishing(oGirl.X, oGirl.Y, VANISH_SMALL)
                                 oGirl = Nothing
                                 Exit Sub
                             Else
@@ -165,7 +165,7 @@ Module HitCheckModule
     Public Sub HitCheckItemToGirl()
         Dim i As Integer
         If oGirl Is Nothing Then Exit Sub
-        For i = 0 To 99
+        For i = 0 To ITEMS_MAX - 1
             If oItem(i) IsNot Nothing Then
                 If IsHit(oItem(i), oGirl) = 1 Then
                     GetItem(i)

@@ -8,13 +8,13 @@ Module InfoModule
         Dim lBlack As Long = DX.GetColor(0, 0, 0)
         Dim lX, lY As Integer
         Dim i, lV As Integer
-        ' At Func 250 nothing is drawn; at Func 100 only the two score lines are drawn.
-        If Func = 250 Then Exit Sub
+        ' On the clear screen nothing is drawn; on the title only the two score lines are drawn.
+        If Func = FUNC_CLEAR Then Exit Sub
         DX.DrawString(165, 5, "SCORE", lRed)
         DX.DrawString(165, 30, Format(oScore.Score, "00000000"), lWhite)
         DX.DrawString(375, 5, "HI-SCORE", lRed)
         DX.DrawString(375, 30, Format(oScore.HiScore, "00000000"), lWhite)
-        If Func = 100 Then Exit Sub
+        If Func = FUNC_TITLE Then Exit Sub
         DX.DrawString(165, 420, "HP", lRed)
         If oGirl IsNot Nothing Then
             If oGirl.HP > 0 Then
@@ -39,10 +39,10 @@ Module InfoModule
         DX.DrawString(375, 420, "BURST", lRed)
         lX = 375
         lY = 450
-        DX.DrawBox(lX, lY, lX + 100, lY + 8, lBlack, 0)
+        DX.DrawBox(lX, lY, lX + BAR_MAX, lY + 8, lBlack, 0)
         If oGirl IsNot Nothing Then
             ' An MP of 1000 fills the 100 px frame; an MP of 250 gives 25 px.
-            lV = oGirl.MP / 1000 * 100
+            lV = oGirl.MP / CHARGE_MAX * BAR_MAX
             DX.DrawBox(lX, lY, lX + lV, lY + 8, lYellow, 1)
         End If
 

@@ -158,7 +158,7 @@ Module MainModule
         Dim h As Integer
 
         '背景標示
-        DxLibDLL.DX.DrawGraph(160, 0, hBack(0), 0)
+        DxLibDLL.DX.DrawGraph(SCREEN_X, SCREEN_Y, hBack(0), 0)
 
         'グラフィックのサイズを取得する
         DxLibDLL.DX.GetGraphSize(hTitle, w, h)
@@ -271,7 +271,7 @@ Module MainModule
 
         Dim keyState As Integer
 
-        DrawGraph(160, 0, hClear, 0)
+        DrawGraph(SCREEN_X, SCREEN_Y, hClear, 0)
 
         vGameOverCnt += 1
         keyState = DxLibDLL.DX.GetJoypadInputState(DxLibDLL.DX.DX_INPUT_PAD1)
@@ -306,7 +306,7 @@ Module MainModule
     Public Sub GameOver()
         SetDrawBright(255, 255, 255)
 
-        DxLibDLL.DX.DrawGraph(160, 0, hGameOver, 0)
+        DxLibDLL.DX.DrawGraph(SCREEN_X, SCREEN_Y, hGameOver, 0)
 
         vGameOverCnt += 1
         ' The game over screen is held for 180 frames before returning to the title.
@@ -332,7 +332,7 @@ Module MainModule
     End Function
 
     ''' <summary>
-    ''' Each pool is emptied up to its MAX - 1. Vanish and item pools use a fixed 99.
+    ''' Each pool is emptied up to its MAX - 1.
     ''' </summary>
     Public Sub ObjectClear()
         Dim i As Integer
@@ -349,13 +349,13 @@ Module MainModule
             oBallet(i) = Nothing
         Next
 
-        For i = 0 To 99
+        For i = 0 To VANISH_MAX - 1
             oVanish(i) = Nothing
         Next
 
         oGirlVanish = Nothing
 
-        For i = 0 To 99
+        For i = 0 To ITEMS_MAX - 1
             oItem(i) = Nothing
         Next
 

@@ -13,8 +13,8 @@ Public Class Shot
         ' Index 0 is normal and 1 is laser. The normal shot has more power (2) but is slower (4
         ' against 6).
         Dim aAP() As Integer = New Integer() {2, 1}
-        aSpeed(SHOT_NORMAL) = 4
-        aSpeed(SHOT_LASER) = 6
+        aSpeed(SHOT_NORMAL) = SHOT_SPEED
+        aSpeed(SHOT_LASER) = LASER_SPEED
         fShotType = pShotType
         ' A pShotType outside 0 to 1 throws IndexOutOfRangeException here.
         fAP = aAP(fShotType)

@@ -10,7 +10,7 @@ Module ShotModule
     Public Sub ShotMove()
         Dim i As Integer
 
-        For i = 0 To 99
+        For i = 0 To SHOTS_MAX - 1
             If Not (oShot(i) Is Nothing) Then
                 oShot(i).ShotMove()
                 ' Out is set by Sprite.Move when the shot crosses a play-field edge.
@@ -24,7 +24,7 @@ Module ShotModule
     Public Sub ShotDraw()
         Dim i As Integer
 
-        For i = 0 To 99
+        For i = 0 To SHOTS_MAX - 1
             If Not (oShot(i) Is Nothing) Then
                 oShot(i).Draw()
             End If

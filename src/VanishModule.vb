@@ -5,7 +5,7 @@ Module VanishModule
     Public Sub VanishDraw()
         Dim i As Integer
 
-        For i = 0 To 99
+        For i = 0 To VANISH_MAX - 1
             If Not (oVanish(i) Is Nothing) Then
                 oVanish(i).VanishDraw()
                 If oVanish(i).beErase = 1 Then
