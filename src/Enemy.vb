@@ -37,7 +37,7 @@ Public Class Enemy
     '****************************************************************
     Public Sub New(pEnemyType As Integer, pX As Double, pY As Double)
 
-        fEnemyType = pEnemyType ''１：敵の種類をセット
+        fEnemyType = pEnemyType ''敵の種類をセット
 
         ' Handle index for types 8 and up is one less than the type; for example, type 10 uses
         ' hEnemy(9).
@@ -50,28 +50,28 @@ Public Class Enemy
         End If
 
         ' Kind is KIND_GROUND only for types 5–7.
-        If fEnemyType < 5 Or fEnemyType >= 8 Then ''２：向きをセット（１：左向き　０：右向き）
+        If fEnemyType < 5 Or fEnemyType >= 8 Then ''空中か地上かをセット
             fKind = KIND_AIR
         Else
             fKind = KIND_GROUND
         End If
 
         ' HP per type: 0–2 and 5–7 take 2, 3–4 take 30, 8–9 take 60, 10 and up take 300.
-        If fEnemyType < 3 Or (fEnemyType >= 5 And fEnemyType <= 7) Then  ''３：ＨＰをセット
+        If fEnemyType < 3 Or (fEnemyType >= 5 And fEnemyType <= 7) Then  ''ＨＰをセット
             fHP = 2
-        ElseIf fEnemyType >= 3 And fEnemyType <= 4 Then ''３：ＨＰをセット
+        ElseIf fEnemyType >= 3 And fEnemyType <= 4 Then ''ＨＰをセット
             fHP = 30
-        ElseIf fEnemyType = 8 Or fEnemyType = 9 Then ''３：ＨＰをセット
+        ElseIf fEnemyType = 8 Or fEnemyType = 9 Then ''ＨＰをセット
             fHP = 60
-        ElseIf fEnemyType >= 10 Then ''３：ＨＰをセット
+        ElseIf fEnemyType >= 10 Then ''ＨＰをセット
             fHP = 300
         End If
 
-        Me.X = pX ''４：敵の座標をセット
+        Me.X = pX ''敵の座標をセット
         Me.Y = pY
 
         ' Types 5–7 and 10 and up keep vMoveTime at 0. Their movement does not use it.
-        Select Case fEnemyType ''５：停止時間をセット
+        Select Case fEnemyType ''移動時間をセット
             Case 0 To 2
                 vMoveTime = 30
             Case 3 To 4
@@ -82,20 +82,20 @@ Public Class Enemy
                 vMoveTime = 60
         End Select
 
-        If fEnemyType = 2 Then ''６：停止時間をセット
+        If fEnemyType = 2 Then ''停止時間をセット
             vStayTime = 50
         Else
             vStayTime = 150
         End If
 
-        If fEnemyType >= 10 Then ''７：Reviseをセット
+        If fEnemyType >= 10 Then ''Reviseをセット
             Me.Revise = 1
         Else
             Me.Revise = 0
         End If
 
         ' Types 3 and up always fire. Only types 0–2 roll for it.
-        fCanShot = 0 ''８：fCanShotをセット
+        fCanShot = 0 ''fCanShotをセット
         If fEnemyType < 3 Then
             ' DxLib GetRand returns 0 to the given maximum inclusive. So a small enemy gets to
             ' shoot 1 time in 6 at rank 0, and 1 time in 2 at rank 9.
@@ -110,8 +110,8 @@ Public Class Enemy
             fCanShot = 1
         End If
 
-        vTime = 0 ''１０：timeを初期化
-        fKill = 0 ''１１：fKillを初期化
+        vTime = 0 ''timeを初期化
+        fKill = 0 ''fKillを初期化
 
     End Sub
 
@@ -155,7 +155,7 @@ Public Class Enemy
     End Sub
 
     Public Sub SetMove_Zako()
-        Select Case fEnemyType ''６：敵の動きセット
+        Select Case fEnemyType ''敵の動きセット
             Case 0 : SetMove_Sub0()
             Case 1 : SetMove_Sub1()
             Case 2 : SetMove_Sub2()
