@@ -1,7 +1,7 @@
 Imports DxLibDLL
 Public Class FPS
     Private Const N As Integer = 60
-    Private Const d As Integer = 60
+    Private Const FRAME_RATE As Integer = 60
     Private mStartTime As Integer = 0
     Private mCount As Integer = 0
     Private mFps As Double = 0
@@ -31,7 +31,7 @@ Public Class FPS
         Dim tookTime As Integer = DX.GetNowCount() - mStartTime
         ' Frame mCount should end at mCount*1000/60 ms. At frame 30 that is 500 ms, so after 480
         ' ms it sleeps 20.
-        Dim waitTime As Integer = CInt(mCount * 1000 / d - tookTime)
+        Dim waitTime As Integer = CInt(mCount * 1000 / FRAME_RATE - tookTime)
         If (waitTime > 0) Then
             Threading.Thread.Sleep(waitTime)
         End If

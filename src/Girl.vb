@@ -56,11 +56,11 @@ Public Class Girl
             fInvinsible -= 1
         End If
 
-        Dim dbIPT As Integer = GetJoypadInputState(DX_INPUT_KEY_PAD1)
+        Dim keyState As Integer = GetJoypadInputState(DX_INPUT_KEY_PAD1)
 
         ' PushChange makes the switch happen on the press edge, so holding the button toggles the
         ' weapon only once.
-        If (dbIPT And oConfig.ChangeButton) Then
+        If (keyState And oConfig.ChangeButton) Then
             If oKey.PushChange = 0 Then
 
                 fArm = 1 - fArm
@@ -72,7 +72,7 @@ Public Class Girl
             oKey.PushChange = 0
         End If
 
-        If (dbIPT And oConfig.BombButton) Then
+        If (keyState And oConfig.BombButton) Then
 
             If oBomb Is Nothing And fBomb > 0 Then
 
@@ -87,7 +87,7 @@ Public Class Girl
             End If
         End If
 
-        If (dbIPT And oConfig.MagicButton) Then
+        If (keyState And oConfig.MagicButton) Then
 
             ' Needs a full 1000 MP and no active bomb, and empties the gauge.
             If oBomb Is Nothing And fMP >= CHARGE_MAX Then
@@ -109,16 +109,16 @@ Public Class Girl
 
         ' If opposite directions are both held, down wins over up and right wins over left. A
         ' diagonal moves 3 on each axis.
-        If (dbIPT And 8) <> 0 Then
+        If (keyState And 8) <> 0 Then
             dY = -GIRL_SPEED
         End If
-        If (dbIPT And 1) <> 0 Then
+        If (keyState And 1) <> 0 Then
             dY = GIRL_SPEED
         End If
-        If (dbIPT And 2) <> 0 Then
+        If (keyState And 2) <> 0 Then
             dX = -GIRL_SPEED
         End If
-        If (dbIPT And 4) <> 0 Then
+        If (keyState And 4) <> 0 Then
             dX = GIRL_SPEED
         End If
 

@@ -11,15 +11,15 @@ Module HitCheckModule
     End Sub
     '-------- ショットとエネミーの当たり判定
     Public Sub HitCheckShotToEnemy()
-        ' lWork keeps the enemy's class from before DamageEnemy runs, so the shot decision below
+        ' lClass keeps the enemy's class from before DamageEnemy runs, so the shot decision below
         ' uses the class the enemy had when hit.
-        Dim i, j, lWork As Integer
+        Dim i, j, lClass As Integer
         For i = 0 To SHOTS_MAX - 1
             If oShot(i) IsNot Nothing Then
                 For j = 0 To ENEMIES_MAX - 1
                     If oEnemy(j) IsNot Nothing Then
                         If IsHit(oShot(i), oEnemy(j)) = 1 Then
-                            lWork = oEnemy(j).EnemyClass
+                            lClass = oEnemy(j).EnemyClass
                             DamageEnemy(j, oShot(i).AP, 0)
                             ' Normal shots vanish on their first hit. Lasers pass through
                             ' CLASS_ZAKO enemies and stop only on an enemy of a higher class.
@@ -30,7 +30,7 @@ Module HitCheckModule
                                 ' IsHit reads it again.
                                 Exit For
                             Else
-                                If lWork > CLASS_ZAKO Then
+                                If lClass > CLASS_ZAKO Then
                                     oShot(i) = Nothing
                                     Exit For
                                 End If

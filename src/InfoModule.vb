@@ -48,19 +48,19 @@ Module InfoModule
 
     End Sub
     Public Sub DrawBossHP()
-        Dim lMax As Integer
+        Dim lLength As Integer
         Dim lBlue As Long = DX.GetColor(0, 0, 255)
         Dim lRed As Long = DX.GetColor(255, 0, 0)
         If oEnemy(vBossID) Is Nothing Then
-            lMax = 310
+            lLength = 310
         Else
             ' The red bar grows as boss HP falls from 300. For HP 150, 150/300*310 gives 155 px.
             ' With no boss, the bar is full.
-            lMax = (300 - oEnemy(vBossID).HP) / 300 * 310
+            lLength = (300 - oEnemy(vBossID).HP) / 300 * 310
         End If
 
         DX.DrawBox(165, 60, 470, 70, lBlue, 1)
-        DX.DrawBox(165, 60, 165 + lMax, 70, lRed, 1)
+        DX.DrawBox(165, 60, 165 + lLength, 70, lRed, 1)
 
     End Sub
 
