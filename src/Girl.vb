@@ -245,12 +245,10 @@ Public Class Girl
         Dim dY As Double
         Dim i As Integer
         Dim n As Integer
-        Dim intCnt As Integer
 
-        intCnt = aShotCnt(fLevel)
         ' The loop end is inclusive: level 0 gives 3 shots, level 1 gives 5, matching the five aPx
         ' entries.
-        For i = 0 To intCnt
+        For i = 0 To aShotCnt(fLevel)
 
             n = ShotID()
 
