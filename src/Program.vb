@@ -386,16 +386,16 @@ Module MainModule
             If (vRankPnt < 0) Then
                 vRankPnt = 20 + vRankPnt
                 vRankLev -= 1
-                Dim nokori As Integer
+                Dim floorLev As Integer
                 ' The level floor is one below the number of stages reached. Loop 1 stage 3 gives
                 ' 1, and loop 2 stage 1 gives 4. It is never below 0.
-                nokori = (vLoop - 1) * 5 + (vStage - 1)
-                nokori -= 1
-                If (nokori < 0) Then
-                    nokori = 0
+                floorLev = (vLoop - 1) * 5 + (vStage - 1)
+                floorLev -= 1
+                If (floorLev < 0) Then
+                    floorLev = 0
                 End If
-                If (vRankLev < nokori) Then
-                    vRankLev = nokori
+                If (vRankLev < floorLev) Then
+                    vRankLev = floorLev
                 End If
             End If
         End If
