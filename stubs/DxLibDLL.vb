@@ -270,6 +270,7 @@ Namespace DxLibDLL
                 ClientSize = New Size(640, 480)
                 If pWindowMode = 0 Then
                     FormBorderStyle = FormBorderStyle.None
+                    StartPosition = FormStartPosition.Manual
                     Bounds = Screen.PrimaryScreen.Bounds
                 Else
                     FormBorderStyle = FormBorderStyle.FixedSingle
